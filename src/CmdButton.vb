@@ -807,11 +807,13 @@ Public Class CmdButton
 
             Else
                 ' The release happened off the button, so the press is undone: the cached image
-                ' and state come back and no click is raised.
-                If mLastState = ButtonStateType.ButtonDown Then
-                    ShowButtonImage(ButtonImageIndex.DownEnabled)
-                Else
-                    ShowButtonImage(ButtonImageIndex.UpEnabled)
+                ' (when an image list is set) and state come back and no click is raised.
+                If Not mIconImage Is Nothing Then
+                    If mLastState = ButtonStateType.ButtonDown Then
+                        ShowButtonImage(ButtonImageIndex.DownEnabled)
+                    Else
+                        ShowButtonImage(ButtonImageIndex.UpEnabled)
+                    End If
                 End If
                 picCanvas.Refresh()
                 picIcon.Refresh()
