@@ -1,4 +1,4 @@
-' Windows Forms under Mono keeps one X connection, so the test classes run one after another.
+' Mono's Windows Forms crashed when two test classes drove it at once, so they run one after another.
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
