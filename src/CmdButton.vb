@@ -140,6 +140,8 @@ Public Class CmdButton
         End Get
         Set(ByVal value As ButtonCornersRoundingStyle)
             mCornersRoundStyle = value
+            ' The next Paint rebuilds the Region in the new style.
+            blnFirstPaint = True
         End Set
     End Property
 
@@ -157,6 +159,7 @@ Public Class CmdButton
         End Get
         Set(ByVal value As Integer)
             mCornerRadius = value
+            blnFirstPaint = True
         End Set
     End Property
 
@@ -797,23 +800,28 @@ Public Class CmdButton
             Dim ctrl As Control = New Control
             If sender Is picCanvas Then ctrl = CType(sender, PictureBox)
             If sender Is lblText Then ctrl = CType(sender, Label)
+            If sender Is picIcon Then ctrl = CType(sender, PictureBox)
             If ctrl Is Nothing Then ctrl = Me
 
             ' If the mouse is within the regions of the control, raise the click event,
             ' otherwise revert to the previous state.
-            If (e.X > -ctrl.Left And e.X <= picCanvas.Width And e.Y > -ctrl.Top) And e.Y <= picCanvas.Height Then
+            If (e.X > -ctrl.Left And e.X <= picCanvas.Width - ctrl.Left And e.Y > -ctrl.Top) And e.Y <= picCanvas.Height - ctrl.Top Then
 
                 RaiseEvent ButtonMouseClick(Me)
 
             Else
-                ' The release happened off the button, so the press is undone: the cached image
-                ' (when an image list is set) and state come back and no click is raised.
+                ' The release happened off the button, so the press is undone: the cached image and
+                ' text and icon height (when an image list is set) and state come back and no click
+                ' is raised.
+                Dim int As Integer
                 If Not mIconImage Is Nothing Then
                     If mLastState = ButtonStateType.ButtonDown Then
                         ShowButtonImage(ButtonImageIndex.DownEnabled)
+                        int = 1
                     Else
                         ShowButtonImage(ButtonImageIndex.UpEnabled)
                     End If
+                    lblText.Location = New Point(GetButtonDefaultTextLoc.X, GetButtonDefaultTextLoc.Y + int)
                 End If
                 picCanvas.Refresh()
                 picIcon.Refresh()
@@ -823,8 +831,8 @@ Public Class CmdButton
 
                 'If btn has icon show it
                 If Not mIconList Is Nothing Then
-                    ' This puts the icon back at its resting height after an aborted press.
-                    picIcon.Top = mIconLocation.Y
+                    ' This puts the icon back at the height of the restored state after an aborted press.
+                    picIcon.Top = mIconLocation.Y + int
                 End If
 
             End If
@@ -916,8 +924,8 @@ Public Class CmdButton
 
 
     Private Sub CmdButton_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Resize
-        ' This flag is never cleared, so after the first resize every Paint rebuilds the Region
-        ' from the current size.
+        ' The next Paint rebuilds the Region from the current size; Paint clears the flag, as
+        ' setting the Region invalidates the control and would otherwise repaint it endlessly.
         blnFirstPaint = True
     End Sub
 
@@ -1031,9 +1039,13 @@ Public Class CmdButton
 
             ' Set the user control's Region object by the path object
             Dim rgn As Region = New Region(path)
+            path.Dispose()
             ' The Region clips both drawing and mouse hits, so clicks on the cut-off corners do
-            ' not reach the control.
+            ' not reach the control. The replaced Region is released.
+            Dim oldRgn As Region = Me.Region
             Me.Region = rgn
+            If Not oldRgn Is Nothing Then oldRgn.Dispose()
+            blnFirstPaint = False
 
         End If
     End Sub

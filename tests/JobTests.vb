@@ -179,7 +179,8 @@ Public Class JobTests
     End Sub
 
     ''' <summary>
-    ''' Load resizes the control, so the next Paint cuts the corners of the chosen style, 5 pixels in radius.
+    ''' Load resizes the control, so the next Paint cuts the corners of the chosen style, 5 pixels in radius;
+    ''' later paints keep that Region, since setting a new one would paint the control again, endlessly.
     ''' </summary>
     <Theory>
     <InlineData(CmdButton.ButtonCornersRoundingStyle.AllCornersRounded, False, False)>
@@ -193,6 +194,9 @@ Public Class JobTests
             Assert.Equal(topLeft, button.Region.IsVisible(2, 0))
             Assert.Equal(topRight, button.Region.IsVisible(80, 0))
             Assert.True(button.Region.IsVisible(41, 10))
+            Dim shape = button.Region
+            Raise(button, "Paint", New PaintEventArgs(g, button.ClientRectangle))
+            Assert.Same(shape, button.Region)
         End Using
     End Sub
 
