@@ -32,7 +32,7 @@ Partial Class CmdButton
             picIcon.Dispose()
 
             ' Dereference the variables
-            mIconImage = Nothing
+            mImageList = Nothing
             mIconList = Nothing
 
             ' Dispose the component list

@@ -41,7 +41,7 @@ Public Class CmdButton
     ' =======================
     'Structure Variables
     ' =======================
-    Private mIconImage As ImageList
+    Private mImageList As ImageList
     Private mIconList As ImageList
     Private mIconLocation As Point
 
@@ -580,11 +580,11 @@ Public Class CmdButton
     ''' My.Resources.images_BuuttonName1_Button(value as integer setter to keep track of the imagelist)</remarks>
     Public Overloads Property ButtonImageList() As ImageList
         Get
-            Return mIconImage
+            Return mImageList
         End Get
         Set(ByVal value As ImageList)
 
-            mIconImage = value
+            mImageList = value
 
             ' If AutoSize is disabled, default to normal temp CmdButton width of image width of image list
             If Not mAutoWidth Then
@@ -610,11 +610,11 @@ Public Class CmdButton
             ' ButtonImageIndex values 0 to 5 are used directly as ImageList positions, so the list
             ' must hold at least that many images in enum order; a shorter list makes Images.Item
             ' throw ArgumentOutOfRangeException.
-            picCanvas.Image = mIconImage.Images.Item(ImageIndex)
+            picCanvas.Image = mImageList.Images.Item(ImageIndex)
         Else
             ' When the control is disabled, this ignores the requested index and always shows
             ' image 2 (UpDisabled), so a toggled-down button looks up while disabled.
-            picCanvas.Image = mIconImage.Images.Item(2)
+            picCanvas.Image = mImageList.Images.Item(2)
         End If
     End Sub
 
@@ -703,7 +703,7 @@ Public Class CmdButton
     ''' </summary>
     ''' <remarks>For toggled buttons it sets the alternative in toggled and not toggled too</remarks>
     Private Sub SetButtonDown()
-        If Not mIconImage Is Nothing Then
+        If Not mImageList Is Nothing Then
 
             'Button has been pressed down, set current state as down state
             mButtonCurrentState = ButtonStateType.ButtonDown
@@ -752,7 +752,7 @@ Public Class CmdButton
     ''' <param name="ButtonState">Current state of the button</param>
     ''' <remarks>shifts the button if is up or down </remarks>
     Private Sub SetButtonState(ByVal ButtonState As ButtonStateType)
-        If mIconImage Is Nothing Then
+        If mImageList Is Nothing Then
             ' No image, so exit out
             Me.mButtonState = ButtonState
             Exit Sub
@@ -814,7 +814,7 @@ Public Class CmdButton
                 ' text and icon height (when an image list is set) and state come back and no click
                 ' is raised.
                 Dim int As Integer
-                If Not mIconImage Is Nothing Then
+                If Not mImageList Is Nothing Then
                     If mLastState = ButtonStateType.ButtonDown Then
                         ShowButtonImage(ButtonImageIndex.DownEnabled)
                         int = 1
@@ -848,7 +848,7 @@ Public Class CmdButton
     Private Sub SetButtonUp()
 
         ' Check to make sure the button has an image.
-        If Not mIconImage Is Nothing Then
+        If Not mImageList Is Nothing Then
             ' Toggle buttons keep the image chosen at MouseDown; only Normal buttons spring back
             ' on release.
             If mClickBehavior = ButtonClickBehaveType.Normal Then
@@ -891,7 +891,7 @@ Public Class CmdButton
     ''' now have reminded that to be more styled.
     ''' </summary>
     Private Sub CmdButton_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove, lblText.MouseMove, picCanvas.MouseMove, picIcon.MouseMove
-        If Not mIconImage Is Nothing Then
+        If Not mImageList Is Nothing Then
             ' While the mouse button is held, hover must not replace the pressed image with a
             ' highlighted one.
             If mButtonCurrentState = ButtonStateType.ButtonDown Then Exit Sub
@@ -1060,7 +1060,7 @@ Public Class CmdButton
     Private Sub ShowNormalButtonState()
         ' This restores the non-highlighted image for the current state; a disabled button keeps
         ' its image.
-        If Not mIconImage Is Nothing AndAlso Me.Enabled Then
+        If Not mImageList Is Nothing AndAlso Me.Enabled Then
             If mButtonState = ButtonStateType.ButtonUp Then
                 ShowButtonImage(ButtonImageIndex.UpEnabled)
             Else
@@ -1238,7 +1238,7 @@ Public Class CmdButton
 
             ' Re-applying the state makes ShowButtonImage pick the disabled image, or the enabled
             ' one again, after Enabled changes.
-            If Not mIconImage Is Nothing Then
+            If Not mImageList Is Nothing Then
                 SetButtonState(mButtonState)
                 ButtonRefresh()
             End If
