@@ -708,7 +708,7 @@ Public Class CmdButton
             'Button has been pressed down, set current state as down state
             mButtonCurrentState = ButtonStateType.ButtonDown
 
-            Dim int As Integer
+            Dim intOffset As Integer
             If mClickBehavior = ButtonClickBehaveType.Toggle Then
                 If mButtonState = ButtonStateType.ButtonUp Then
 
@@ -716,28 +716,28 @@ Public Class CmdButton
                     ShowButtonImage(ButtonImageIndex.DownEnabled)
                     ' In the down state the text and icon are drawn 1 pixel lower. For a default
                     ' text Y of 4, the label goes to Y 5.
-                    int = 1
+                    intOffset = 1
                 Else
                     mButtonState = ButtonStateType.ButtonUp
                     ShowButtonImage(ButtonImageIndex.UpEnabled)
-                    ' Nothing is 0 for an Integer, so the up state uses no offset.
-                    int = Nothing
+                    ' The up state uses no offset.
+                    intOffset = 0
                 End If
             Else
                 mButtonState = ButtonStateType.ButtonDown
                 ShowButtonImage(ButtonImageIndex.DownEnabled)
-                int = 1
+                intOffset = 1
             End If
 
             With lblText
                 ' The default location is recomputed before the 1-pixel press offset is added.
-                .Location = New Point(GetButtonDefaultTextLoc.X, GetButtonDefaultTextLoc.Y + int)
+                .Location = New Point(GetButtonDefaultTextLoc.X, GetButtonDefaultTextLoc.Y + intOffset)
                 .Refresh()
             End With
 
             If Not mIconList Is Nothing Then
                 ' The icon follows the text down 1 pixel while pressed.
-                picIcon.Top = mIconLocation.Y + int
+                picIcon.Top = mIconLocation.Y + intOffset
             End If
 
             picCanvas.Refresh()
@@ -759,24 +759,24 @@ Public Class CmdButton
         End If
 
         ' Determine which stage to draw CmdButton (up or down)
-        Dim int As Integer
+        Dim intOffset As Integer
         If ButtonState = ButtonStateType.ButtonDown Then
             ShowButtonImage(ButtonImageIndex.DownEnabled)
-            int = 1
+            intOffset = 1
         Else
             ShowButtonImage(ButtonImageIndex.UpEnabled)
-            int = Nothing
+            intOffset = 0
         End If
 
         ' Return the text down a pixel (if down state)
         With lblText
-            .Location = New Point(GetButtonDefaultTextLoc.X, GetButtonDefaultTextLoc.Y + int)
+            .Location = New Point(GetButtonDefaultTextLoc.X, GetButtonDefaultTextLoc.Y + intOffset)
             .Refresh()
         End With
 
         ' If icon is set, then update icon position
         If Not mIconList Is Nothing Then
-            picIcon.Top = mIconLocation.Y + int
+            picIcon.Top = mIconLocation.Y + intOffset
         End If
 
         Me.mButtonState = ButtonState
@@ -813,15 +813,15 @@ Public Class CmdButton
                 ' The release happened off the button, so the press is undone: the cached image and
                 ' text and icon height (when an image list is set) and state come back and no click
                 ' is raised.
-                Dim int As Integer
+                Dim intOffset As Integer
                 If Not mImageList Is Nothing Then
                     If mLastState = ButtonStateType.ButtonDown Then
                         ShowButtonImage(ButtonImageIndex.DownEnabled)
-                        int = 1
+                        intOffset = 1
                     Else
                         ShowButtonImage(ButtonImageIndex.UpEnabled)
                     End If
-                    lblText.Location = New Point(GetButtonDefaultTextLoc.X, GetButtonDefaultTextLoc.Y + int)
+                    lblText.Location = New Point(GetButtonDefaultTextLoc.X, GetButtonDefaultTextLoc.Y + intOffset)
                 End If
                 picCanvas.Refresh()
                 picIcon.Refresh()
@@ -832,7 +832,7 @@ Public Class CmdButton
                 'If btn has icon show it
                 If Not mIconList Is Nothing Then
                     ' This puts the icon back at the height of the restored state after an aborted press.
-                    picIcon.Top = mIconLocation.Y + int
+                    picIcon.Top = mIconLocation.Y + intOffset
                 End If
 
             End If
