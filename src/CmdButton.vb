@@ -613,8 +613,8 @@ Public Class CmdButton
             picCanvas.Image = mImageList.Images.Item(ImageIndex)
         Else
             ' When the control is disabled, this ignores the requested index and always shows
-            ' image 2 (UpDisabled), so a toggled-down button looks up while disabled.
-            picCanvas.Image = mImageList.Images.Item(2)
+            ' the UpDisabled image, so a toggled-down button looks up while disabled.
+            picCanvas.Image = mImageList.Images.Item(ButtonImageIndex.UpDisabled)
         End If
     End Sub
 
@@ -939,9 +939,9 @@ Public Class CmdButton
     Private Sub cmdButton_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         If blnFirstPaint Then
             Dim radius As Integer = mCornerRadius
-            ' The radius is an Integer, so this maps 0 or any negative value to 1; a radius of 0
+            ' This maps 0 or any negative value to 1; a radius of 0
             ' would give arcs with a zero-size box.
-            If radius < 0.1 Then radius = 1
+            If radius < 1 Then radius = 1
 
             Dim left As Single = 0
             Dim top As Single = 0
