@@ -798,9 +798,9 @@ Public Class CmdButton
 
             ' Define control dimensions
             Dim ctrl As Control = New Control
-            If sender Is picCanvas Then ctrl = CType(sender, PictureBox)
-            If sender Is lblText Then ctrl = CType(sender, Label)
-            If sender Is picIcon Then ctrl = CType(sender, PictureBox)
+            If sender Is picCanvas Then ctrl = picCanvas
+            If sender Is lblText Then ctrl = lblText
+            If sender Is picIcon Then ctrl = picIcon
             If ctrl Is Nothing Then ctrl = Me
 
             ' If the mouse is within the regions of the control, raise the click event,
